@@ -1,0 +1,10 @@
+namespace journal.record
+{
+    public interface DataFilter
+    { 
+        byte[] input(ref byte[] bytes);
+
+        byte[] output(ref byte[] bytes);
+    }
+
+}

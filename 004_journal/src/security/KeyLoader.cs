@@ -1,0 +1,9 @@
+namespace journal.security
+{
+    public interface KeyLoader
+    {
+        byte[] load();
+
+        void save(byte[] bytes);
+    }
+}
