@@ -312,7 +312,7 @@ Partial Class worksForm
         '
         Me.boldbutton.CheckOnClick = True
         Me.boldbutton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.boldbutton.Image = My.Resources.Resource.boldbut1
+        Me.boldbutton.Image = My.Resources.Resources.boldbut1
         Me.boldbutton.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.boldbutton.Name = "boldbutton"
         Me.boldbutton.Size = New System.Drawing.Size(23, 22)
@@ -383,7 +383,7 @@ Partial Class worksForm
         'addtopic
         '
         Me.addtopic.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.addtopic.Image = My.Resources.Resource.add
+        Me.addtopic.Image = My.Resources.Resources.add
         Me.addtopic.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.addtopic.Margin = New System.Windows.Forms.Padding(2, 1, 0, 2)
         Me.addtopic.Name = "addtopic"
