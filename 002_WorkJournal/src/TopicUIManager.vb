@@ -138,6 +138,10 @@ Public Class TopicUIManager
     End Function
 
     Public Function getTopicUI(ByVal name As String) As TopicUI
+        ' Nothing is selected before the first tab's topic is; Hashtable refuses a Nothing key.
+        If IsNothing(name) Then
+            Return Nothing
+        End If
         Return topics.Item(name)
     End Function
 

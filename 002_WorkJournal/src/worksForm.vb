@@ -158,7 +158,7 @@ Public Class worksForm
 
     Private Sub tabCtl_Selected(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles tabCtl.Selected
 
-        If state >= ACTIVE Then
+        If state >= ACTIVE AndAlso Not IsNothing(tuiManager.getTopicUI(e.TabPage.Name)) Then
             tuiManager.changeSelectedTopic(e.TabPage.Name)
             tuiManager.initSelectedTopic()
 
@@ -789,7 +789,9 @@ Public Class worksForm
 
                     'item.name = "page " + index
                     Dim attachmentID As Integer = Integer.Parse(e.Item.Name.Substring(5))
-                    diaryUI.changeAttachment(attachmentID)
+                    ' changeAttachment rebuilds the list, which Mono still uses after this event, so
+                    ' the page changes once the click is handled.
+                    Me.BeginInvoke(New Action(Of Integer)(AddressOf diaryUI.changeAttachment), attachmentID)
 
                 End If
             End If
