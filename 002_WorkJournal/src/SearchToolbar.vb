@@ -34,6 +34,8 @@ Public Class SearchToolbar
                 textbox = CType(item, ToolStripTextBox)
                 If textbox.Name.Equals(SEARCH_TEXTBOX_NAME) Then
                     Me.searchText = textbox
+                    ' Mono sizes a tool strip text box to its text; it keeps the designer's width.
+                    Me.searchText.TextBox.MinimumSize = New Size(200, 0)
                 End If
 
             ElseIf TypeOf item Is ToolStripLabel Then
