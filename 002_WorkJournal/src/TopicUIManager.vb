@@ -275,7 +275,7 @@ Public Class TopicUIManager
 
         For Each key In Me.topics.Keys
             tui = CType(Me.topics.Item(key), TopicUI)
-            If tui.getTabDisplayName().Equals(displayName) Then
+            If tui.getProperty().getTabName().Equals(displayName) Then
                 Return True
             End If
         Next
