@@ -24,6 +24,24 @@ Public Class TopicTextBox
 		End Try
 	End Sub
 
+	''' <summary>
+	''' Mono throws from SelectionFont where the caret stands on a line that holds no text, such as
+	''' the last line after LoadFile; no single font is selected there, so Nothing is given, as for
+	''' a selection of mixed fonts.
+	''' </summary>
+	Public Shadows Property SelectionFont() As Font
+		Get
+			Try
+				Return MyBase.SelectionFont
+			Catch ex As NullReferenceException
+				Return Nothing
+			End Try
+		End Get
+		Set(ByVal value As Font)
+			MyBase.SelectionFont = value
+		End Set
+	End Property
+
 	Private Sub TopicTextBox_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles MyBase.LinkClicked
 		Dim link As String = e.LinkText
 		' Only links starting with "http" or "ftp" are opened by the shell; all others are
