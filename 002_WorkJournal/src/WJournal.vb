@@ -160,6 +160,11 @@ Public Class WJournal
   End Function
 
   Public Sub save()
+    ' The tablets are saved first: saving an index in an older layout moves its version to V2.0,
+    ' which journal.prop and topics.dat must then record.
+    For Each tablet As JournalTablet In loadedTopicTbl.Values
+      tablet.save()
+    Next
     Dim defaultTopic As JournalTablet = getDefaultTopic()
     Dim prop As TabletProperty = defaultTopic.getProperty
     ' Must keep the field order that load parses, e.g. "MyJournal,MyJournal,wjf,V1.0".
@@ -175,9 +180,6 @@ Public Class WJournal
 
     journalProperties.save()
     tablets.save()
-    For Each tablet As JournalTablet In loadedTopicTbl.Values
-      tablet.save()
-    Next
   End Sub
 
   Public Function getExistentTopics() As PropertyCollection
