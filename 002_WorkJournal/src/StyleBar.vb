@@ -129,7 +129,10 @@ Public Class StyleBar
 
 	Public Sub setSelectedFont(ByVal name As String, ByVal size As String)
 		Me.familyCombox.SelectedItem = name
-		Me.fontSizeCombox.SelectedItem = size
+		' Mono clears the selection for a size that is not in the list, and getSelectedFont needs one.
+		If Me.fontSizeCombox.Items.Contains(size) Then
+			Me.fontSizeCombox.SelectedItem = size
+		End If
 	End Sub
 
 	''' <summary>
