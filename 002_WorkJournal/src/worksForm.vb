@@ -790,8 +790,10 @@ Public Class worksForm
                     'item.name = "page " + index
                     Dim attachmentID As Integer = Integer.Parse(e.Item.Name.Substring(5))
                     ' changeAttachment rebuilds the list, which Mono still uses after this event, so
-                    ' the page changes once the click is handled.
-                    Me.BeginInvoke(New Action(Of Integer)(AddressOf diaryUI.changeAttachment), attachmentID)
+                    ' another page is shown once the click is handled.
+                    If attachmentID <> diaryUI.getPageId() Then
+                        Me.BeginInvoke(New Action(Of Integer)(AddressOf diaryUI.changeAttachment), attachmentID)
+                    End If
 
                 End If
             End If
