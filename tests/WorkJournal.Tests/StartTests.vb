@@ -28,4 +28,21 @@ Public Class StartTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub aboutBoxOpensFromTheHelpMenuAndOkClosesIt()
+        Ui.run(Sub()
+                   Dim form As worksForm = shownForm()
+                   newJournal(form, Ui.newFolder())
+                   form.AboutToolStripMenuItem.PerformClick()
+                   Ui.settle()
+                   Dim about As AboutBoxWorksJournal = My.Forms.AboutBoxWorksJournal
+                   Assert.True(about.Visible)
+                   Assert.Equal("Work Journal", about.LabelProductName.Text)
+                   about.OKButton.PerformClick()
+                   Ui.settle()
+                   Assert.False(about.Visible)
+                   closeJournal(form)
+               End Sub)
+    End Sub
+
 End Class

@@ -70,13 +70,18 @@ Public Module Ui
                  End Sub)
     End Sub
 
+    ' Kept here until they have answered, so that no waiting timer is collected.
+    Private ReadOnly timers As New List(Of Windows.Forms.Timer)
+
     Private Sub whenOpen(ByVal match As Func(Of Form, Boolean), ByVal answer As Action(Of Form))
         Dim timer As New Windows.Forms.Timer()
         timer.Interval = 50
+        timers.Add(timer)
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
                                        If f.Visible AndAlso match(f) Then
                                            timer.Stop()
+                                           timers.Remove(timer)
                                            answer(f)
                                            Return
                                        End If
