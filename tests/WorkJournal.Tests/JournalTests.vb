@@ -109,4 +109,27 @@ Public Class JournalTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub exitSavesTheOpenJournalAndAFailingLoadIsReported()
+        Ui.run(Sub()
+                   Dim form As worksForm = shownForm()
+                   Dim path As String = Ui.newFolder()
+                   newJournal(form, path)
+                   type(form, "kept on exit")
+                   ' The window stays, as the other tests share it.
+                   Dim closing As FormClosingEventHandler = Sub(sender, e) e.Cancel = True
+                   AddHandler form.FormClosing, closing
+                   form.ExitToolStripMenuItem.PerformClick()
+                   RemoveHandler form.FormClosing, closing
+                   Assert.Contains("kept on exit", IO.File.ReadAllText(IO.Path.Combine(path, "MyJournal.wjf")))
+                   closeJournal(form)
+
+                   Dim broken As String = Ui.newFolder()
+                   IO.File.WriteAllText(IO.Path.Combine(broken, "topics.dat"), "tbt1:CalendarTopic,a,wjf,V2.0,x,maybe" & vbLf)
+                   Dim messages As New List(Of String)
+                   openFrom(form, broken, messages:=messages)
+                   Assert.Equal(New String() {"Error in loading journal from " & broken}, messages)
+               End Sub)
+    End Sub
+
 End Class
