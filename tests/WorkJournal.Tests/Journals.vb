@@ -20,13 +20,7 @@ Public Module Journals
     Public Sub newJournal(ByVal form As worksForm, ByVal path As String, Optional ByVal messages As List(Of String) = Nothing)
         Ui.whenShown(Of NewJournalDialog)(Sub(d)
                                               d.path.Text = path
-                                              If messages IsNot Nothing Then
-                                                  Ui.whenMessage(messages)
-                                              End If
-                                              d.OK_Button.PerformClick()
-                                              If d.Visible Then
-                                                  d.Cancel_Button.PerformClick()
-                                              End If
+                                              confirm(d, d.OK_Button, d.Cancel_Button, messages)
                                           End Sub)
         form.NewJournalToolStripMenuItem.PerformClick()
         Ui.settle()
@@ -49,6 +43,20 @@ Public Module Journals
                                      End Sub)
         form.OpenToolStripMenuItem.PerformClick()
         Ui.settle()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks OK, keeping in messages what a message box says; a dialog that stays open (its input
+    ''' refused) is cancelled.
+    ''' </summary>
+    Private Sub confirm(ByVal dialog As Form, ByVal ok As Button, ByVal cancel As Button, ByVal messages As List(Of String))
+        If messages IsNot Nothing Then
+            Ui.whenMessage(messages)
+        End If
+        ok.PerformClick()
+        If dialog.Visible Then
+            cancel.PerformClick()
+        End If
     End Sub
 
     Public Sub login(ByVal password As String)
@@ -92,13 +100,7 @@ Public Module Journals
                                        d.topicType.SelectedItem = type
                                        d.newTopic.Text = name
                                        d.datasecurity.Checked = secure
-                                       If messages IsNot Nothing Then
-                                           Ui.whenMessage(messages)
-                                       End If
-                                       d.OK_Button.PerformClick()
-                                       If d.Visible Then
-                                           d.Cancel_Button.PerformClick()
-                                       End If
+                                       confirm(d, d.OK_Button, d.Cancel_Button, messages)
                                    End Sub)
         form.TopicToolStripMenuItem.PerformClick()
         Ui.settle()
