@@ -82,6 +82,31 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub aWordTypedOnAnotherDayIsFoundBeforeSaving()
+        Ui.run(Sub()
+                   Dim form As worksForm = shownForm()
+                   newJournal(form, Ui.newFolder())
+                   pickDay(form, first.AddMonths(-1))
+                   type(form, "far away plum")
+                   pickDay(form, first)
+                   type(form, "today here")
+                   form.SearchTopicToolStripMenuItem.PerformClick()
+                   form.searchText.Text = "plum"
+                   Dim messages As New List(Of String)
+                   Ui.whenMessage(messages)
+
+                   form.prevSrchButton.PerformClick()
+                   Assert.Empty(messages)
+                   Assert.Equal(first.AddMonths(-1), form.calendar.SelectionStart)
+                   Assert.Equal("plum", box(form).SelectedText)
+                   form.prevSrchButton.PerformClick()
+                   Ui.settle()
+                   Assert.Equal(New String() {"No more search results."}, messages)
+                   closeJournal(form)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub aSingleDocumentIsSearchedBothWays()
         Ui.run(Sub()
                    Dim form As worksForm = shownForm()

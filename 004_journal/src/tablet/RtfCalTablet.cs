@@ -121,7 +121,7 @@ namespace journal.tablet
             byte[] bytes = new byte[0];
             PrimaryCalRecord primary = getRecord(date);
 
-            if (primary != null && primary.getHeader() != null && primary.getHeader().getLength() > 0)
+            if (primary != null && !primary.isRecordEmpty())
             {
                 if (id == 0)
                 {
