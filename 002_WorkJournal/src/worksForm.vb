@@ -639,8 +639,8 @@ Public Class worksForm
 
         Threading.Thread.Sleep(1000)
 
-        Dim tabletname As String = datafile.Substring(datafile.LastIndexOf("\") + 1, datafile.LastIndexOf(".wjf") - datafile.LastIndexOf("\") - 1)
-        Dim datadir As String = datafile.Substring(0, datafile.LastIndexOf("\"))
+        Dim tabletname As String = datafile.Substring(datafile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, datafile.LastIndexOf(".wjf") - datafile.LastIndexOf(IO.Path.DirectorySeparatorChar) - 1)
+        Dim datadir As String = datafile.Substring(0, datafile.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
         If hasIndex Then
 

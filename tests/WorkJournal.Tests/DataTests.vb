@@ -59,11 +59,11 @@ Public Class DataTests
     End Function
 
     ''' <summary>
-    ''' Tools > Import Tablet Data with the file given as the dialog parses it (with backslashes).
+    ''' Tools > Import Tablet Data with the file given as Browse gives it.
     ''' </summary>
     Private Sub import(ByVal form As worksForm, ByVal file As String, ByVal withIndex As Boolean, ByVal fixDate As String)
         Ui.whenShown(Of DataImport)(Sub(d)
-                                        d.filepath.Text = file.Replace("/", "\")
+                                        d.filepath.Text = file
                                         d.hasIndex.Checked = withIndex
                                         d.FixDate.Text = fixDate
                                         d.OK_Button.PerformClick()
