@@ -43,7 +43,8 @@ Public Class Properties
     Public Sub save()
         Using writer As New StreamWriter(IO.Path.Combine(Me.path, Me.fileName))
             For Each name As Object In Me.Keys
-                writer.WriteLine(name & Me.seperator & Me.getProperty(name))
+                ' passwordtext holds the password of the running session, which no file keeps.
+                If Not "passwordtext".Equals(name) Then writer.WriteLine(name & Me.seperator & Me.getProperty(name))
             Next
         End Using
     End Sub

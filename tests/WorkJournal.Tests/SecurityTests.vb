@@ -45,6 +45,7 @@ Public Class SecurityTests
                    Assert.Equal("enabled", props.getProperty("security"))
                    Assert.Equal("enabled", props.getProperty("dataencryption"))
                    Assert.Equal(Global.journal.security.SecurityUtil.hash("pw1"), props.getProperty("passwordhash"))
+                   Assert.Null(props.getProperty("passwordtext"))
                    Assert.Equal("6", props.getProperty("tabsize"))
                    Assert.Equal("14", props.getProperty("fontsize"))
                    Assert.True(IO.File.Exists(IO.Path.Combine(path, "key.dat")))
