@@ -18,18 +18,29 @@ Public Module Ui
         SyncLock GetType(Ui)
             If host Is Nothing Then
                 Dim ready As New ManualResetEvent(False)
+                ' What kept the window thread from starting (no display, say).
+                Dim notStarted As ExceptionDispatchInfo = Nothing
                 Dim thread As New Thread(Sub()
-                                             Dim control As New Control()
-                                             control.CreateControl()
-                                             host = control
-                                             AddHandler Application.ThreadException, Sub(sender, e) unhandled = ExceptionDispatchInfo.Capture(e.Exception)
+                                             Try
+                                                 Dim control As New Control()
+                                                 control.CreateControl()
+                                                 host = control
+                                                 AddHandler Application.ThreadException, Sub(sender, e) unhandled = ExceptionDispatchInfo.Capture(e.Exception)
+                                             Catch ex As Exception
+                                                 notStarted = ExceptionDispatchInfo.Capture(ex)
+                                             End Try
                                              ready.Set()
-                                             Application.Run()
+                                             If host IsNot Nothing Then Application.Run()
                                          End Sub)
                 thread.SetApartmentState(ApartmentState.STA)
                 thread.IsBackground = True
                 thread.Start()
-                ready.WaitOne()
+                If Not ready.WaitOne(TimeSpan.FromSeconds(10)) Then
+                    Throw New TimeoutException("The window thread did not start.")
+                End If
+                If notStarted IsNot Nothing Then
+                    notStarted.Throw()
+                End If
             End If
         End SyncLock
         Dim failure As ExceptionDispatchInfo = Nothing
