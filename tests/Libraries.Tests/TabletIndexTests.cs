@@ -5,7 +5,7 @@ using Xunit;
 // Block allocation of a tablet's record file.
 public class TabletIndexTests
 {
-    private class NoFile : IndexFile
+    internal class NoFile : IndexFile
     {
         public void load(TabletIndex topicIndex) { }
         public void save(TabletIndex topicIndex) { }

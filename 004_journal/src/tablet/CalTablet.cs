@@ -138,7 +138,8 @@ namespace journal.tablet
                 }
                 catch (Exception)
                 {
-                    indexMgr.removeIndex(date);
+                    // the stored record keeps its index, and a later call reads it again
+                    return createRecord(date);
                 }
             }
 
@@ -167,7 +168,8 @@ namespace journal.tablet
                     }
                     catch (Exception)
                     {
-                        idx.removeAttachment(id);
+                        // the stored page keeps its index, and a later call reads it again
+                        return null;
                     }
                 }
             }

@@ -161,69 +161,74 @@ namespace journal.tablet
         {
             mutex.WaitOne();
 
-            // set the index...
-            foreach (PrimaryCalRecord record in recordTable.Values)
+            try
             {
-                updateRecordIndex(record);
-            }
-
-            indexMgr.save();
-
-            ArrayList removeList = new ArrayList();
-
-            foreach (PrimaryCalRecord record in recordTable.Values)
-            {
-                if (record.isRecordEmpty())
+                // set the index...
+                foreach (PrimaryCalRecord record in recordTable.Values)
                 {
-                    removeList.Add(record);
-                    continue;
+                    updateRecordIndex(record);
                 }
 
-                Header header = record.getHeader();
+                indexMgr.save();
 
-                if (indexMgr.hasIndex(header.getDate()))
+                ArrayList removeList = new ArrayList();
+
+                foreach (PrimaryCalRecord record in recordTable.Values)
                 {
-                    IndexData idx = indexMgr.getIndex(header.getDate());
-
-                    header.setVersion(2);
-                    header.setStart(idx.getStart());
-                    header.setEnd(idx.getEnd());
-                    header.setLength(record.getLength());
-
-                    if (record.isModified() || record.isCreated())
+                    if (record.isRecordEmpty())
                     {
-                        loader.save(record);
+                        removeList.Add(record);
+                        continue;
                     }
 
-                    // save the loaded attachments, rest are old/already saved attachments...
-                    IList<GenericCalRecord> attachmentList = record.getLoadedAttachmentRecords();
-                    foreach (GenericCalRecord r in attachmentList)
-                    {
-                        if (!r.isEmpty())
-                        {
-                            if (r.isModified() || r.isCreated())
-                            {
-                                GenericIndexData gIdx = indexMgr.getAttachmentIndex(header.getDate(), r.getId());
-                                header = r.getHeader();
-                                header.setVersion(2);
-                                header.setStart(gIdx.getStart());
-                                header.setEnd(gIdx.getEnd());
-                                header.setLength(r.getLength());
+                    Header header = record.getHeader();
 
-                                loader.save(r);
-                                continue;
+                    if (indexMgr.hasIndex(header.getDate()))
+                    {
+                        IndexData idx = indexMgr.getIndex(header.getDate());
+
+                        header.setVersion(2);
+                        header.setStart(idx.getStart());
+                        header.setEnd(idx.getEnd());
+                        header.setLength(record.getLength());
+
+                        if (record.isModified() || record.isCreated())
+                        {
+                            loader.save(record);
+                        }
+
+                        // save the loaded attachments, rest are old/already saved attachments...
+                        IList<GenericCalRecord> attachmentList = record.getLoadedAttachmentRecords();
+                        foreach (GenericCalRecord r in attachmentList)
+                        {
+                            if (!r.isEmpty())
+                            {
+                                if (r.isModified() || r.isCreated())
+                                {
+                                    GenericIndexData gIdx = indexMgr.getAttachmentIndex(header.getDate(), r.getId());
+                                    header = r.getHeader();
+                                    header.setVersion(2);
+                                    header.setStart(gIdx.getStart());
+                                    header.setEnd(gIdx.getEnd());
+                                    header.setLength(r.getLength());
+
+                                    loader.save(r);
+                                    continue;
+                                }
                             }
                         }
                     }
                 }
-            }
 
-            foreach (PrimaryCalRecord rec in removeList)
+                foreach (PrimaryCalRecord rec in removeList)
+                {
+                    recordTable.Remove(rec.getHeader().getDate());
+                }
+            }
+            finally
             {
-                recordTable.Remove(rec.getHeader().getDate());
+                mutex.ReleaseMutex();
             }
-
-            mutex.ReleaseMutex();
         }
 
         protected override GenericCalRecord loadAttachment(GenericIndexData gIdx)

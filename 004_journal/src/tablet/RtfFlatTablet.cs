@@ -66,47 +66,68 @@ namespace journal.tablet
         {
             mutex.WaitOne();
 
-            FileStream fs = new FileStream(filePath, FileMode.Open, FileAccess.Read);
-
-            int start = 0;
-
-            byte[] data = new byte[MAX];
-
-            fs.Seek(start, SeekOrigin.Begin);
-
-            byte[] filteredData;
-            MemoryStream ms = new MemoryStream();
-            int n;
-            while (fs.CanRead && (n = fs.Read(data, 0, MAX)) > 0)
+            FileStream fs = null;
+            try
             {
-                ms.Write(data, 0, n);
-            }
-            fs.Close();
+                fs = new FileStream(filePath, FileMode.Open, FileAccess.Read);
 
-            byte[] raw = ms.ToArray();
-            filteredData = filter.input(ref raw);
-            content = filteredData;
-            ms.Close();
-            ms.Dispose();
-            mutex.ReleaseMutex();
+                int start = 0;
+
+                byte[] data = new byte[MAX];
+
+                fs.Seek(start, SeekOrigin.Begin);
+
+                byte[] filteredData;
+                MemoryStream ms = new MemoryStream();
+                int n;
+                while (fs.CanRead && (n = fs.Read(data, 0, MAX)) > 0)
+                {
+                    ms.Write(data, 0, n);
+                }
+                fs.Close();
+
+                byte[] raw = ms.ToArray();
+                filteredData = filter.input(ref raw);
+                content = filteredData;
+                ms.Close();
+                ms.Dispose();
+            }
+            finally
+            {
+                if (fs != null)
+                {
+                    fs.Close();
+                }
+                mutex.ReleaseMutex();
+            }
         }
 
         public override void save()
         {
             mutex.WaitOne();
 
-            byte[] filteredData = filter.output(ref content);
-
-            FileStream fs = new FileStream(filePath, FileMode.Create, FileAccess.Write);
-
-            if (fs.CanWrite)
+            FileStream fs = null;
+            try
             {
-                fs.Write(filteredData, 0, filteredData.Length);
-                fs.Flush();
-                fs.Close();
-            }
+                byte[] filteredData = filter.output(ref content);
 
-            mutex.ReleaseMutex();
+                fs = new FileStream(filePath, FileMode.Create, FileAccess.Write);
+
+                if (fs.CanWrite)
+                {
+                    fs.Write(filteredData, 0, filteredData.Length);
+                    fs.Flush();
+                    fs.Close();
+                }
+            }
+            finally
+            {
+                if (fs != null)
+                {
+                    fs.Close();
+                }
+                mutex.ReleaseMutex();
+            }
         }
 
         public override void close()

@@ -61,6 +61,8 @@ namespace journal.tablet
                 int len = fs.Read(buf, 0, blockSize);
                 count += len;
                 blockCount++;
+                // a short last block is padded with zeros, not with the previous block's bytes
+                Array.Clear(buf, len, blockSize - len);
 
                 if (len != blockSize && len != 0 && !fs.CanRead)
                 {
@@ -77,11 +79,17 @@ namespace journal.tablet
                 {
                     if (isHeader(buf))
                     {
+                        preBlockCount = blockCount - 1;
                         if (isEnd(buf))
                         {// fix punished for legacy error
                             return createRecord(st, buf, preBlockCount);
                         }
                         readyForEnd = true;
+                    }
+                    else
+                    {
+                        // blocks before a header belong to no record
+                        continue;
                     }
                 }
                 else if (isEnd(buf))
@@ -115,10 +123,9 @@ namespace journal.tablet
         private int getPadLen(byte[] buf)
         {
             int len = blockSize;
-            while (buf[--len] == 0)
-                ;
+            while (len > 0 && buf[len - 1] == 0)
+                len--;
 
-            len++;
             return len;
         }
 
