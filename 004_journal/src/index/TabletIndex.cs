@@ -39,7 +39,7 @@ namespace journal.index
          */
         public TabletIndex(String name, IndexFile idxfile, int blockSize)
         {
-            this.indexMutex = new System.Threading.Mutex(true, name);
+            this.indexMutex = new System.Threading.Mutex(false, name);
 
             this.blockSize = blockSize;
             this.name = name;
@@ -205,6 +205,10 @@ namespace journal.index
             {
                 indexes.removeIndex(date);
                 freeBlockCollector.addBlocks(idx.getStart(), idx.getEnd());
+                foreach (GenericIndexData gIdx in idx.getAttachments())
+                {
+                    freeBlockCollector.addBlocks(gIdx.getStart(), gIdx.getEnd());
+                }
             }
         }
 

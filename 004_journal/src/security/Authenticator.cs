@@ -34,6 +34,10 @@ namespace journal.security
             
             String[] words = login.Split(slashchrs);
             returnValue = LogonUser(words[1], words[0], new string(password), 2, 0, ref tokenHandle);
+            if (tokenHandle != IntPtr.Zero)
+            {
+                CloseHandle(tokenHandle);
+            }
 
             return returnValue;
         }

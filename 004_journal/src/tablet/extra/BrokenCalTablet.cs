@@ -30,6 +30,7 @@ namespace journal.tablet.extra
                 tabletIndex.addIndex(firstDate, start, end, length);
                 firstDate = firstDate.addDays(1);
             }
+            wjf.close();
             tabletIndex.save();
         }
 
@@ -49,6 +50,7 @@ namespace journal.tablet.extra
                 tablet.setRecord(firstDate, (byte[])rec.getContent());
                 firstDate = firstDate.addDays(1);
             }
+            wjf.close();
             tablet.save();
         }
 
@@ -64,6 +66,7 @@ namespace journal.tablet.extra
             {
                 recList.Add(rec);
             }
+            wjf.close();
 
             for (int i = recList.Count - 1; i >= 0; i--)
             {
