@@ -55,7 +55,11 @@ Public Class CalendarTopicUI
                 Me.box.LoadFile(stream, RichTextBoxStreamType.RichText)
                 stream.Close()
             Catch ex As Exception
-                CType(record, RtfCalRecord).setContent(New Byte() {})
+                If attachId = 0 Then
+                    CType(record, RtfCalRecord).setContent(New Byte() {})
+                Else
+                    record.getAttachment(attachId).setContent(New Byte() {})
+                End If
                 Me.box.Clear()
                 Me.box.resetDefautFont()
             End Try

@@ -8,7 +8,7 @@ Public Class Logger
     Public Sub New()
         filen = FreeFile()
         Dim srcFile As String = "c:\temp\wj.log"
-        FileOpen(filen, srcFile, OpenMode.Random, _
+        FileOpen(filen, srcFile, OpenMode.Append, _
            OpenAccess.Write, OpenShare.LockWrite)
 
     End Sub
@@ -16,6 +16,6 @@ Public Class Logger
     Public Sub log(ByRef subject As String, ByRef msg As String)
 
         Dim logmsg As String = DateTime.Now.ToString() & " [" & subject & "] " & msg & vbCrLf
-        FilePut(filen, logmsg)
+        Print(filen, logmsg)
     End Sub
 End Class

@@ -33,9 +33,9 @@ Public Class TopicUIManager
         Me.cal = cal
         Me.pageList = pageList
         Me.textBoxListener = textBoxListener
-        ' The mutex is named, so it is shared with any process that opens the same name. The
-        ' creating thread requests initial ownership.
-        Me.uiMutex = New Mutex(True, "TopicUIManager")
+        ' The mutex is named, so it is shared with any process that opens the same name. It is
+        ' held only while a topic is selected.
+        Me.uiMutex = New Mutex(False, "TopicUIManager")
     End Sub
 
     Public Sub setJournal(ByRef journal As WJournal)
@@ -244,7 +244,8 @@ Public Class TopicUIManager
         Dim l As TopicVisibilityListener
 
         tui = Me.topics.Item(prop.getName())
-        tui.setTabDisplayName(prop.getTabName(), 0)
+        ' The page shown stays, with its number after the new name.
+        tui.setTabDisplayName(prop.getTabName() & If(tui.getPageId() = 0, "", ":" & tui.getPageId()), tui.getPageId())
 
         For Each l In Me.listeners
             l.updateTopic(prop)

@@ -634,8 +634,9 @@ Public Class worksForm
 
     Private Sub ImportData()
 
-        Dim temp As String = uiManager.getStatusBar().getText()
-        uiManager.getStatusBar().setText("Importing Data")
+        ' This runs on the worker's thread, so the window is reached through Invoke.
+        Dim temp As String = CStr(Me.Invoke(New Func(Of String)(Function() uiManager.getStatusBar().getText())))
+        Me.Invoke(New MethodInvoker(Sub() uiManager.getStatusBar().setText("Importing Data")))
 
         Threading.Thread.Sleep(1000)
 
@@ -663,9 +664,10 @@ Public Class worksForm
 
         Threading.Thread.Sleep(1000)
 
-        uiManager.getStatusBar().setText(temp)
-
-        Application.UseWaitCursor = False
+        Me.Invoke(New MethodInvoker(Sub()
+                                        uiManager.getStatusBar().setText(temp)
+                                        Application.UseWaitCursor = False
+                                    End Sub))
 
     End Sub
 
@@ -732,13 +734,17 @@ Public Class worksForm
 
     Private Sub DataImportItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataImportItem.Click
 
+        ' Only a calendar tablet takes imported days.
+        If Not TypeOf journal.getTopic(tuiManager.getSelectedTopic()) Is CalTablet Then Exit Sub
         Dim result As DialogResult = DataImport.ShowDialog()
 
         If result = System.Windows.Forms.DialogResult.OK Then
             hasIndex = DataImport.hasIndex.Checked()
             datafile = DataImport.filepath.Text
-            If DataImport.FixDate.TextLength > 0 Then
-                fixDate = DateTime.Parse(DataImport.FixDate.Text)
+            ' Only an import without index uses the fix date, which must then be a date.
+            If Not DateTime.TryParse(DataImport.FixDate.Text, fixDate) AndAlso Not hasIndex Then
+                MessageBox.Show("Fix date '" & DataImport.FixDate.Text & "' is not a date.")
+                Exit Sub
             End If
 
             tablet = journal.getTopic(tuiManager.getSelectedTopic())
@@ -763,6 +769,7 @@ Public Class worksForm
         Dim myreq As HttpWebRequest = WebRequest.Create("http://www.vendor-updates.example/latest")
         Try
             Dim res As HttpWebResponse = myreq.GetResponse()
+            res.Close()
 
         Catch
 
@@ -772,7 +779,9 @@ Public Class worksForm
 
     Private Sub InspectTabletDataToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InspectTabletDataToolStripMenuItem.Click
 
-        Dim tablet As CalTablet = journal.getTopic(tuiManager.getSelectedTopic())
+        Dim tablet As CalTablet = TryCast(journal.getTopic(tuiManager.getSelectedTopic()), CalTablet)
+        ' Only a calendar tablet has days to inspect.
+        If IsNothing(tablet) Then Exit Sub
 
         Dim di As DataInspection = New DataInspection(tablet)
         di.ShowDialog()

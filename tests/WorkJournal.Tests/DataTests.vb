@@ -68,6 +68,9 @@ Public Class DataTests
                                         d.FixDate.Text = fixDate
                                         d.OK_Button.PerformClick()
                                     End Sub)
+        ' The import runs on a worker's thread; as .NET does under a debugger, Mono then refuses
+        ' that thread's use of the window.
+        Control.CheckForIllegalCrossThreadCalls = True
         form.DataImportItem.PerformClick()
         While form.DataImporter.IsBusy
             Application.DoEvents()
@@ -87,6 +90,10 @@ Public Class DataTests
                    legacyWjf(lost, "Lost", "lost one", "lost two")
 
                    import(form, IO.Path.Combine(other, "Other.wjf"), True, "")
+                   Dim messages As New List(Of String)
+                   Ui.whenMessage(messages)
+                   import(form, IO.Path.Combine(lost, "Lost.wjf"), False, "2020-13-45")
+                   Assert.Equal(New String() {"Fix date '2020-13-45' is not a date."}, messages)
                    import(form, IO.Path.Combine(lost, "Lost.wjf"), False, "2020-03-10")
 
                    Dim tablet As CalTablet = CType(form.tuiManager.getSelectedTopicUI().getJournalTopic(), CalTablet)
@@ -125,6 +132,10 @@ Public Class DataTests
                    Dim today As String = New JDate(Date.Today.Ticks).ToString()
                    Assert.Equal(New String() {today & " (1) ok", today & " ok", "2001-2-3 ok"}, good.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries))
                    Assert.Equal("", bad)
+
+                   ' A single-document tablet has no days to inspect.
+                   newTablet(form, "Notes", "Single Document Tablet")
+                   form.InspectTabletDataToolStripMenuItem.PerformClick()
                    closeJournal(form)
                End Sub)
     End Sub

@@ -96,7 +96,15 @@ Public Class TabletTests
                    showTab(form, "MyJournal")
                    rename(form, "Diary")
                    Assert.Equal("Diary", form.tabCtl.TabPages("MyJournal").Text)
+                   ' Renamed while a page is shown, the tablet keeps that page and its main text.
+                   type(form, "main text")
+                   form.AddAttachmentToolStripMenuItem.PerformClick()
+                   rename(form, "Diary")
+                   Assert.Equal("Diary:1", form.tabCtl.TabPages("MyJournal").Text)
                    save(form)
+                   form.pageListView.Items(0).Selected = True
+                   Ui.settle()
+                   Assert.Equal("main text", box(form).Text.TrimEnd())
                    closeJournal(form)
 
                    openFrom(form, path)
