@@ -79,7 +79,7 @@ Public Class JournalSetting
 
     End Sub
     Private Sub TabletSecurityEanble_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles JournalSecurityEnable.CheckedChanged
-        If JournalSecurityEnable.Enabled Then
+        If JournalSecurityEnable.Checked Then
             Password.Enabled = True
             retypePassword.Enabled = True
         Else
@@ -89,7 +89,7 @@ Public Class JournalSetting
     End Sub
 
     Private Sub SecureScreenEnable_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SecureScreenEnable.CheckedChanged
-        If SecureScreenEnable.Enabled Then
+        If SecureScreenEnable.Checked Then
             If (Password.Enabled And Password.Text.Length > 0) Then
                 UseTabletPwd.Enabled = True
             Else

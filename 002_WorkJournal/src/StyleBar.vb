@@ -104,7 +104,6 @@ Public Class StyleBar
 		If Me.familyCombox.SelectedIndex >= 0 Then
 			Dim name As String = Me.familyCombox.SelectedItem.ToString()
 			If checkFontFamily(name) Then
-				Dim family As New FontFamily(name)
 				Dim size As Single = System.Single.Parse(Me.fontSizeCombox.SelectedItem.ToString())
 				Dim style As FontStyle = FontStyle.Regular
 				If Me.boldButton.Checked Then
@@ -118,7 +117,7 @@ Public Class StyleBar
 					style = style Or FontStyle.Underline
 				End If
 				Try
-					Return New Font(family, size, style)
+					Return New Font(name, size, style)
 				Catch ex As Exception
 					Return Nothing
 				End Try

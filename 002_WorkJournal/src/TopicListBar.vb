@@ -36,7 +36,7 @@ Public Class TopicListBar
     Public Sub remove(ByRef prop As TabletProperty)
         If table.Contains(prop.getName) Then
             table.Remove(prop.getName())
-            If Me.combox.Items.Count = 1 And Me.combox.Items.Contains(prop.getName) Then
+            If Me.combox.Items.Count = 1 And Me.combox.Items.Contains(prop.getTabName) Then
                 Me.combox.Items.Clear()
                 Me.combox.Text = ""
             Else
