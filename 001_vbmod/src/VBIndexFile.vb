@@ -136,29 +136,33 @@ Public Class VBIndexFile
                 FileOpen(file, tmpFile, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead, Len(New RecordIndex))
             End If
 
-            While (Not EOF(file))
-                Dim recEl As RecordIndex
-                If (prop.getVersion().Equals("V0.99")) Then
-                    Dim tmp As New RecordIndex_V_0_99()
-                    FileGet(file, tmp, iPos)
-                    recEl = New RecordIndex(tmp, blockSize)
+            ' The file is closed also when a record cannot be read or added.
+            Try
+                While (Not EOF(file))
+                    Dim recEl As RecordIndex
+                    If (prop.getVersion().Equals("V0.99")) Then
+                        Dim tmp As New RecordIndex_V_0_99()
+                        FileGet(file, tmp, iPos)
+                        recEl = New RecordIndex(tmp, blockSize)
 
-                ElseIf (prop.getVersion().Equals("V1.0")) Then
-                    Dim tmp As New RecordIndex_V_1_0()
-                    FileGet(file, tmp, iPos)
-                    recEl = New RecordIndex(tmp, blockSize)
-                Else
-                    Dim tmp As New RecordIndex
-                    FileGet(file, tmp, iPos)
-                    recEl = tmp
-                End If
+                    ElseIf (prop.getVersion().Equals("V1.0")) Then
+                        Dim tmp As New RecordIndex_V_1_0()
+                        FileGet(file, tmp, iPos)
+                        recEl = New RecordIndex(tmp, blockSize)
+                    Else
+                        Dim tmp As New RecordIndex
+                        FileGet(file, tmp, iPos)
+                        recEl = tmp
+                    End If
 
-                Dim recDate As JDate = New JDate(recEl.pDate.Year, recEl.pDate.Month, recEl.pDate.Day)
-                idxMgr.addIndex(recDate, recEl.pStart, recEl.pEnd, recEl.pLength, recEl.pId)
-                ' Random-access record numbers start at 1.
-                iPos += 1
-            End While
-            FileClose(file)
+                    Dim recDate As JDate = New JDate(recEl.pDate.Year, recEl.pDate.Month, recEl.pDate.Day)
+                    idxMgr.addIndex(recDate, recEl.pStart, recEl.pEnd, recEl.pLength, recEl.pId)
+                    ' Random-access record numbers start at 1.
+                    iPos += 1
+                End While
+            Finally
+                FileClose(file)
+            End Try
 
             ' Runs once, after every record has been added.
             idxMgr.checkIntegrity()
