@@ -20,7 +20,7 @@ namespace journal.index
 
         private int blockSize;
 
-        private static JDate NULL_DATE = new JDate((short)1900, (byte)1,(byte)1);
+        private static JDate NULL_DATE = new JDate(1900, 1, 1);
         private static IndexData NULL_INDEX = new IndexData(NULL_DATE, -1, -1, -1);
 
         System.Threading.Mutex indexMutex;
@@ -74,8 +74,7 @@ namespace journal.index
 
         public void addIndex(JDate date, int start, int end, int length, int id)
         {
-            int aID = id;
-            if (aID == 0)
+            if (id == 0)
             {
                 addIndex(date, start, end, length);
             }

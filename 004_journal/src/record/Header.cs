@@ -110,7 +110,7 @@ namespace journal.record
 
         public byte[] getBytes()
         {
-            byte[] ret = new byte[40];
+            byte[] ret = new byte[SIZE];
 
             for (int i = 0; i < SIGN_SIZE; i++)
             {
@@ -125,7 +125,7 @@ namespace journal.record
             byte[] bytes = new byte[30];
             Array.Copy(BitConverter.GetBytes(date.getTicks()), 0, bytes, 0, 8);
             Array.Copy(BitConverter.GetBytes(topicType), 0, bytes, 8, 2);
-            Array.Copy(BitConverter.GetBytes(type), 0, bytes, SIGN_SIZE, 2);
+            Array.Copy(BitConverter.GetBytes(type), 0, bytes, 10, 2);
             Array.Copy(BitConverter.GetBytes(start), 0, bytes, 12, 4);
             Array.Copy(BitConverter.GetBytes(end), 0, bytes, 16, 4);
             Array.Copy(BitConverter.GetBytes(length), 0, bytes, 20, 8);

@@ -187,7 +187,7 @@ namespace journal.tablet
                     {
                         IndexData idx = indexMgr.getIndex(header.getDate());
 
-                        header.setVersion(2);
+                        header.setVersion(GenericCalRecord.REC_VERSION_V2);
                         header.setStart(idx.getStart());
                         header.setEnd(idx.getEnd());
                         header.setLength(record.getLength());
@@ -207,7 +207,7 @@ namespace journal.tablet
                                 {
                                     GenericIndexData gIdx = indexMgr.getAttachmentIndex(header.getDate(), r.getId());
                                     header = r.getHeader();
-                                    header.setVersion(2);
+                                    header.setVersion(GenericCalRecord.REC_VERSION_V2);
                                     header.setStart(gIdx.getStart());
                                     header.setEnd(gIdx.getEnd());
                                     header.setLength(r.getLength());

@@ -12,8 +12,7 @@ namespace journal.record.data
 
         public static RecordDriver createInstance(String filename, DataFilter[] filters)
         {
-            RecordDriver driver = new FileRecordDriver(filename, filters);
-            return driver;
+            return new FileRecordDriver(filename, filters);
         }
 
         protected RecordDriver(DataFilter[] filters)

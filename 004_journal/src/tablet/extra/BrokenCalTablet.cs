@@ -43,9 +43,6 @@ namespace journal.tablet.extra
             while ((rec = wjf.next()) != null)
             {
                 Header header = rec.getHeader();
-                header.getStart();
-                header.getEnd();
-                header.getLength();
                 header.setVersion(GenericCalRecord.REC_VERSION_V2);
                 tablet.setRecord(firstDate, (byte[])rec.getContent());
                 firstDate = firstDate.addDays(1);
