@@ -1,9 +1,0 @@
-namespace journal.index
-{
-    public interface IndexFile
-    {
-        void load(TabletIndex topicIndex);
-
-        void save(TabletIndex topicIndex);
-    }
-}
