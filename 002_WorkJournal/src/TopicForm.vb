@@ -1,5 +1,3 @@
-Imports workjournal.journal
-Imports workjournal.bst
 Public Class TopicForm
     ''' <summary>
     ''' Maps each name listed in topicType to the type id that getSelectedTopicType returns.

@@ -1,8 +1,5 @@
 Imports journal.tablet
 Imports BSTClassLibrary
-Imports WorkJournal.workjournal.io
-Imports WorkJournal.workjournal.bst
-Imports WorkJournal.workjournal.journal
 Imports System.Threading
 Imports System.Windows.Forms
 Imports System.Drawing
