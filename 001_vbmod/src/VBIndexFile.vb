@@ -120,20 +120,20 @@ Public Class VBIndexFile
 
 
     Public Sub load(ByVal idxMgr As TabletIndex) Implements IndexFile.load
-        Dim tmpFile As String = (prop.getPath & "/" & prop.getName & ".idx")
-        Dim idxFile As New IO.FileInfo(tmpFile)
+        Dim idxPath As String = (prop.getPath & "/" & prop.getName & ".idx")
+        Dim idxFile As New IO.FileInfo(idxPath)
         If (idxFile.Exists()) Then
             Dim iPos As Integer = 1
             Dim file As Integer = FreeFile()
 
             If (prop.getVersion().Equals("V0.99")) Then
-                FileOpen(file, tmpFile, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead, Len(New RecordIndex_V_0_99))
+                FileOpen(file, idxPath, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead, Len(New RecordIndex_V_0_99))
             ElseIf (prop.getVersion().Equals("V1.0")) Then
-                FileOpen(file, tmpFile, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead, Len(New RecordIndex_V_1_0))
+                FileOpen(file, idxPath, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead, Len(New RecordIndex_V_1_0))
             Else
                 ' The record length must match the layout the file was written in, or every record
                 ' is misread. Any version other than V0.99 or V1.0 is read as the current layout.
-                FileOpen(file, tmpFile, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead, Len(New RecordIndex))
+                FileOpen(file, idxPath, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead, Len(New RecordIndex))
             End If
 
             ' The file is closed also when a record cannot be read or added.
@@ -171,10 +171,10 @@ Public Class VBIndexFile
 
 
     Public Sub save(ByVal topicIndex As TabletIndex) Implements IndexFile.save
-        Dim tmpFile As String = (prop.getPath & "/" & prop.getName & ".idx")
-        Dim idxFile As New IO.FileInfo(tmpFile)
+        Dim idxPath As String = (prop.getPath & "/" & prop.getName & ".idx")
+        Dim idxFile As New IO.FileInfo(idxPath)
         If (idxFile.Exists()) Then
-            Dim strBakFile As String = tmpFile & ".bak"
+            Dim strBakFile As String = idxPath & ".bak"
             Dim bakFile As New IO.FileInfo(strBakFile)
             If (bakFile.Exists) Then
                 ' The old backup is deleted first because FileInfo.MoveTo fails when the target
@@ -189,30 +189,30 @@ Public Class VBIndexFile
         Dim file As Integer = FreeFile()
         ' After the move above, this path no longer exists, so the index is always written to a
         ' new file and no stale records remain past the last one written.
-        FileOpen(file, tmpFile, OpenMode.Random, , OpenShare.LockReadWrite, Len(New RecordIndex))
+        FileOpen(file, idxPath, OpenMode.Random, , OpenShare.LockReadWrite, Len(New RecordIndex))
 
         ' Write ALL free blocks in using magic date 1900 01 01...
 
         Dim pos As Integer = 1
         Dim allFreeBlocks As ArrayList = topicIndex.getFreeBlocks()
         For Each idxData As Dist In allFreeBlocks
-            Dim strDate As Date = New Date(1900, 1, 1)
+            Dim recDate As Date = New Date(1900, 1, 1)
             ' A length and id of -1 mark the record as a free block rather than an entry.
-            idxEl = New RecordIndex(strDate, idxData.start, idxData.[end], -1, -1)
+            idxEl = New RecordIndex(recDate, idxData.start, idxData.[end], -1, -1)
             FilePut(file, idxEl, pos)
             pos += 1
         Next
 
         ' Handle the rest of the used blocks...
         For Each ind As IndexData In topicIndex.getUsedBlocks().Values
-            Dim strDate As Date = New Date(ind.getDate().getYear(), ind.getDate().getMonth(), ind.getDate().getDays())
-            idxEl = New RecordIndex(strDate, ind.getStart(), ind.getEnd(), ind.getLength(), ind.getId())
+            Dim recDate As Date = New Date(ind.getDate().getYear(), ind.getDate().getMonth(), ind.getDate().getDays())
+            idxEl = New RecordIndex(recDate, ind.getStart(), ind.getEnd(), ind.getLength(), ind.getId())
             FilePut(file, idxEl, pos)
             pos += 1
             Dim attachments As IList(Of GenericIndexData) = ind.getAttachments()
             For Each attachment As GenericIndexData In attachments
-                strDate = New Date(attachment.getDate().getYear(), attachment.getDate().getMonth(), attachment.getDate().getDays())
-                idxEl = New RecordIndex(strDate, attachment.getStart(), attachment.getEnd(), attachment.getLength(), attachment.getId())
+                recDate = New Date(attachment.getDate().getYear(), attachment.getDate().getMonth(), attachment.getDate().getDays())
+                idxEl = New RecordIndex(recDate, attachment.getStart(), attachment.getEnd(), attachment.getLength(), attachment.getId())
                 FilePut(file, idxEl, pos)
                 pos += 1
 
