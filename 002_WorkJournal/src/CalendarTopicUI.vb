@@ -41,7 +41,7 @@ Public Class CalendarTopicUI
         Dim record As PrimaryCalRecord = getCalendarTopic.getRecord(New BSTClassLibrary.JDate(Me.calendarDate.Ticks()))
         Dim content() As Byte
         If attachId = 0 Then
-            content = CType(CType(record, RtfCalRecord).getContent, Byte())
+            content = CType(record.getContent, Byte())
         Else
             Dim attachment As GenericCalRecord = record.getAttachment(attachId)
             content = CType(attachment.getContent, Byte())
@@ -56,7 +56,7 @@ Public Class CalendarTopicUI
                 stream.Close()
             Catch ex As Exception
                 If attachId = 0 Then
-                    CType(record, RtfCalRecord).setContent(New Byte() {})
+                    record.setContent(New Byte() {})
                 Else
                     record.getAttachment(attachId).setContent(New Byte() {})
                 End If
@@ -197,10 +197,10 @@ Public Class CalendarTopicUI
             calendar.RemoveAllBoldedDates()
         End If
         Dim dates As ArrayList = getCalendarTopic.getDateListByMonth(calendar.SelectionStart)
-        Dim ticks As BSTClassLibrary.JDate
+        Dim day As BSTClassLibrary.JDate
         Dim d As DateTime
-        For Each ticks In dates
-            d = New DateTime(ticks.getTicks())
+        For Each day In dates
+            d = New DateTime(day.getTicks())
             calendar.AddBoldedDate(d)
         Next
         My.Forms.worksForm.BoldDate.Enabled = True

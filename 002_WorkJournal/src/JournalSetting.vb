@@ -17,16 +17,14 @@ Public Class JournalSetting
     Private Sub JournalSetting_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim fontFamily As Drawing.FontFamily
         Dim item As Integer
-        Dim temp As Drawing.FontFamily
         Dim val As Object
         For Each fontFamily In System.Drawing.FontFamily.Families
-            temp = fontFamily
             item = FontFamilies.Items.Add(fontFamily.Name)
             val = props.getProperty("fontfamily")
             If Not IsNothing(val) Then
                 ' String.Equals(Object) is true only when the stored value is a String with the
                 ' same text.
-                If temp.Name.Equals(val) Then
+                If fontFamily.Name.Equals(val) Then
                     FontFamilies.SelectedIndex = item
                 End If
             End If

@@ -10,7 +10,6 @@ Public Class LoginForm
     End Sub
 
     Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
-        Dim auth As New journal.security.Authenticator
         Me.passwordtext = Me.PasswordTextBox.Text
         Me.PasswordTextBox.Clear()
         ' Authenticated only if the hash of the typed text equals the stored hash; Cancel or

@@ -132,11 +132,7 @@ Public Class SearchToolbar
             Me.searchSet = New WaterfallSearchSet(tui)
         Else
 
-            Dim selectedDate As DateTime = My.Forms.worksForm.calendar.SelectionStart
-            Dim caltui As CalendarTopicUI = CType(tui, CalendarTopicUI)
-
             Me.searchSet = New CalSearchSet(CType(tui, CalendarTopicUI), Me.status)
-            tui = CType(caltui, CalendarTopicUI)
 
         End If
         Me.displaySearchRange(tui.getProperty())

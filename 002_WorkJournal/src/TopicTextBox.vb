@@ -53,19 +53,15 @@ Public Class TopicTextBox
 
 	Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
 		Dim handled As Boolean = False
-		Dim setformat As Boolean = True
-		If setformat Then
-			If msg.Msg = WM_KEYDOWN Or msg.Msg = WM_SYSKEYDOWN Then
-				Dim key As Keys = keyData
-				Select Case key
-					Case Keys.Control Or Keys.V
-						handled = True
-					Case Keys.Shift Or Keys.Insert
-						handled = True
-					Case Else
-						handled = False
-				End Select
-			End If
+		If msg.Msg = WM_KEYDOWN Or msg.Msg = WM_SYSKEYDOWN Then
+			Select Case keyData
+				Case Keys.Control Or Keys.V
+					handled = True
+				Case Keys.Shift Or Keys.Insert
+					handled = True
+				Case Else
+					handled = False
+			End Select
 		End If
 		If handled Then
 			' On Ctrl+V or Shift+Insert, RTF on the clipboard is replaced with its Unicode text,

@@ -11,7 +11,7 @@ Public Class TopicUIManager
     ''' <summary>
     ''' Every new box uses this 11 pt regular sans-serif font, including for its starting selection.
     ''' </summary>
-    Private DEFAULT_FONT As New System.Drawing.Font(FontFamily.GenericSansSerif, Single.Parse("11"), _
+    Private DEFAULT_FONT As New System.Drawing.Font(FontFamily.GenericSansSerif, 11, _
         System.Drawing.FontStyle.Regular)
 
     Private topics As New Hashtable
@@ -306,7 +306,6 @@ Public Class TopicUIManager
 
         selectedTopic = Me.getSelectedTopic()
         If Not selectedTopic = "" Then
-            Dim selectedtui As TopicUI = CType(Me.topics.Item(selectedTopic), TopicUI)
             tui.setBounds(0, 0, Me.tabCtl.Width - 8, Me.tabCtl.Height - 28)
         End If
     End Sub

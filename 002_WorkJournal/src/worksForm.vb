@@ -39,8 +39,7 @@ Public Class worksForm
         setTabCtlSize()
         doInactivate()
 
-        UriParser.Register(New DocUriParser(), "doc", -1)
-        Dim registered As Boolean = UriParser.IsKnownScheme("doc")
+        UriParser.Register(New DocUriParser(), DocUriParser.SCHEME_NAME, DocUriParser.DEF_PORT)
 
     End Sub
     Private Function doInitialize(ByRef path As String, ByVal created As Boolean) As Boolean
@@ -208,7 +207,7 @@ Public Class worksForm
         '---------=== BE CAREFUL =====----------If I reverse these two lines
         'then it messes up the topics toolbar!
 
-        Dim tmp As JournalTablet = journal.getDefaultTopic()
+        journal.getDefaultTopic()
         tuiManager.addTab(calendarProperty)
 
         tuiManager.initSelectedTopic()
@@ -235,17 +234,17 @@ Public Class worksForm
 
         '-------This block of code is very important because of style selection bar
         'Style selection bar only change if there is such a calendar tablet.
-        Dim calendarTabletName As JournalTablet = journal.getDefaultTopic()
+        Dim calendarTablet As JournalTablet = journal.getDefaultTopic()
 
-        tuiManager.addTab(calendarTabletName.getProperty)
-        uiManager.getStyleBar.setStyle(calendarTabletName.getDocType())
+        tuiManager.addTab(calendarTablet.getProperty)
+        uiManager.getStyleBar.setStyle(calendarTablet.getDocType())
 
         'The tablet whichis to load.
         Dim topicStr As String
 
         For Each topicStr In journal.getLoadedTopicNames()
 
-            If Not calendarTabletName.getProperty.getName().Equals(topicStr) Then
+            If Not calendarTablet.getProperty.getName().Equals(topicStr) Then
                 tuiManager.addTab(journal.getTopic(topicStr).getProperty)
             End If
         Next
@@ -564,7 +563,7 @@ Public Class worksForm
     End Sub
 
     Private Sub TopicPropertiesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim result As DialogResult = TopicProperty.ShowDialog()
+        TopicProperty.ShowDialog()
 
     End Sub
 
