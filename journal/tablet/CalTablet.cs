@@ -21,7 +21,7 @@ namespace journal.tablet
         //index logic.  
         public const String INDEX_V_1_0 = "V1.0";
         public const String INDEX_V_2_0 = "V2.0";
-        public const String INDEX_V_0_9 = "V0.99";
+        public const String INDEX_V_0_99 = "V0.99";
 
         public const int BLOCK_SIZE = 1024;
 
