@@ -195,10 +195,10 @@ Public Class VBIndexFile
 
         Dim pos As Integer = 1
         Dim allFreeBlocks As ArrayList = topicIndex.getFreeBlocks()
-        For Each idxData As Dist In allFreeBlocks
+        For Each freeBlock As Dist In allFreeBlocks
             Dim recDate As Date = New Date(1900, 1, 1)
             ' A length and id of -1 mark the record as a free block rather than an entry.
-            idxEl = New RecordIndex(recDate, idxData.start, idxData.[end], -1, -1)
+            idxEl = New RecordIndex(recDate, freeBlock.start, freeBlock.[end], -1, -1)
             FilePut(file, idxEl, pos)
             pos += 1
         Next
